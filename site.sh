@@ -9,6 +9,7 @@ if [ "$1" = stop ]; then
     for f in "$RUN"/*.pid; do [ -f "$f" ] && kill "$(cat "$f")" 2>/dev/null; rm -f "$f"; done
     exit 0
 fi
+npm ci --prefix src
 dotnet build src/App.vbproj -nologo -v q
 pg_ctlcluster 15 main status >/dev/null || pg_ctlcluster 15 main start
 if [ -z "$(su postgres -c "psql -tAc \"SELECT 1 FROM pg_roles WHERE rolname = 'dietary'\"")" ]; then

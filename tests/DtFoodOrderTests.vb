@@ -88,7 +88,13 @@ Public Class DtFoodOrderTests
     End Sub
 
     <Fact>
-    Public Sub PageCarriesTheDietGroupSetting()
-        Assert.Contains("hdnDietGroup"" type=""hidden"" value=""Y""", Client.GetStringAsync(PageUrl).Result)
+    Public Sub PageCarriesItsQueryStringAndTheDietGroupSetting()
+        Dim strPage As String = Client.GetStringAsync(PageUrl & "?FromDate=01/12/2026&ToDate=02/12/2026&TabLstCurNs=W1&IcuList=N%27)%3Balert(%271").Result
+        Assert.Contains("'01/12/2026'", strPage)
+        Assert.Contains("'02/12/2026'", strPage)
+        Assert.Contains("'W1'", strPage)
+        Assert.Contains("'" & Web.HttpUtility.JavaScriptStringEncode("N');alert('1") & "'", strPage)
+        Assert.DoesNotContain("N');alert('1", strPage)
+        Assert.Contains("hdnDietGroup"" type=""hidden"" value=""Y""", strPage)
     End Sub
 End Class
