@@ -35,7 +35,7 @@ Public Class DtFoodOrderTests
     Public Sub OrderListShowsTodaysBookingsOfTheStation()
         Dim strTable As String = OrderList("", "", "", "N")
         Assert.Equal("B01", Beds(strTable))
-        Assert.Contains("<td align='left'>P1001</td><td align='left'>Ann</td><td align='left'>Soft Diet</td><td align='left'>No salt</td>", strTable)
+        Assert.Contains("<td align='left'>P1001</td><td align='left'>Ann</td><td align='left'>Soft Diet</td><td align='left'>Salt &lt;2 g</td>", strTable)
     End Sub
 
     <Fact>

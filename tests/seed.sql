@@ -3,7 +3,7 @@ INSERT INTO nursing_station VALUES ('W1', 'WARD ONE'), ('ICU', 'INTENSIVE CARE')
 INSERT INTO patient VALUES ('P1001', 'Ann'), ('P2001', 'Bob'), ('Q2001', 'Cid'), ('P3001', 'Dan');
 INSERT INTO diet_group VALUES ('SOFT', 'Soft Diet');
 INSERT INTO diet_booking (ipno, ptno, ns_code, bdc_no, dg_code, dbc_remarks, booked_from, booking_date, bystander) VALUES
-    ('IP1', 'P1001', 'W1', 'B01', 'SOFT', 'No salt', 'NS', current_date, false),
+    ('IP1', 'P1001', 'W1', 'B01', 'SOFT', 'Salt <2 g', 'NS', current_date, false),
     ('IP2', 'P2001', 'W1', 'B02', 'SOFT', 'Today-1', 'DT', current_date - 1, false),
     ('IP3', 'P3001', 'W1', 'B03', NULL, 'Today-2', 'DT', current_date - 2, false),
     ('IP1', 'P1001', 'W1', 'B04', 'SOFT', 'Today-3', 'DT', current_date - 3, false),

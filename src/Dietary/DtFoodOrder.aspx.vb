@@ -54,11 +54,11 @@ Partial Public Class Dietary_DtFoodOrder
                     intSl += 1
                     strTableData = strTableData & "<tr class='clickable-row' data-href='#' style='cursor:pointer'>"
                     strTableData = strTableData & "<td >" & intSl & "</td>"
-                    strTableData = strTableData & "<td align='left'>" & rowData("BDC_NO") & "</td>"
-                    strTableData = strTableData & "<td align='left'>" & rowData("PTNO") & "</td>"
-                    strTableData = strTableData & "<td align='left'>" & rowData("PTNAME") & "</td>"
-                    strTableData = strTableData & "<td align='left'>" & rowData("DGCDESC") & "</td>"
-                    strTableData = strTableData & "<td align='left'>" & rowData("dbc_remarks") & "</td>"
+                    strTableData = strTableData & "<td align='left'>" & HttpUtility.HtmlEncode(rowData("BDC_NO")) & "</td>"
+                    strTableData = strTableData & "<td align='left'>" & HttpUtility.HtmlEncode(rowData("PTNO")) & "</td>"
+                    strTableData = strTableData & "<td align='left'>" & HttpUtility.HtmlEncode(rowData("PTNAME")) & "</td>"
+                    strTableData = strTableData & "<td align='left'>" & HttpUtility.HtmlEncode(rowData("DGCDESC")) & "</td>"
+                    strTableData = strTableData & "<td align='left'>" & HttpUtility.HtmlEncode(rowData("dbc_remarks")) & "</td>"
                     strTableData = strTableData & "<td style='width: 10%'>"
                     If rowData("BOOKEDFROM") = "NS" Then
                         strTableData = strTableData & "<input type='button' class='book-icon' id='#' title='Booked From NS' >"
@@ -67,8 +67,8 @@ Partial Public Class Dietary_DtFoodOrder
                         strTableData = strTableData & "<input type='button' class='diet-icon' id='#' title='Food Added' >"
                     End If
                     strTableData = strTableData & "<input type='hidden' id='hdndbslno' value=" & rowData("DB_SLNO") & ">"
-                    strTableData = strTableData & "<input type='hidden' id='hdnIpNo' value=" & rowData("IPNO") & ">"
-                    strTableData = strTableData & "<input type='hidden' id='hdnPtNo' value=" & rowData("PTNO") & ">"
+                    strTableData = strTableData & "<input type='hidden' id='hdnIpNo' value='" & HttpUtility.HtmlEncode(rowData("IPNO")) & "'>"
+                    strTableData = strTableData & "<input type='hidden' id='hdnPtNo' value='" & HttpUtility.HtmlEncode(rowData("PTNO")) & "'>"
                     strTableData = strTableData & "</td></tr>"
                 Next
                 strTableData = strTableData & "</tbody>"
