@@ -44,7 +44,7 @@
                 if ('<%= HttpUtility.JavaScriptStringEncode(Request("TabLstCurNs")) %>' != "") {
                     $("#DrpNsList").val('<%= HttpUtility.JavaScriptStringEncode(Request("TabLstCurNs")) %>');
                 }
-                LoadOrderList($("#DrpNsList").val(), $("#fromperiod").val(), $("#toperiod").val(), "", '<%= HttpUtility.JavaScriptStringEncode(Request("IcuList")) %>');
+                LoadOrderList($("#DrpNsList").val(), $("#fromperiod").val(), $("#toperiod").val(), "", IcuList);
             });
             $("#DrpNsList, #fromperiod, #toperiod").on("change", ReloadOrderList);
             $("#txtPtNo").on("keydown", function (e) {
