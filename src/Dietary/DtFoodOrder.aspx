@@ -27,18 +27,8 @@
 
         $(function () {
             $("#fromperiod, #toperiod").datepicker({ dateFormat: "dd/mm/yy" });
-            if ('<%= HttpUtility.JavaScriptStringEncode(Request("FromDate")) %>' != "") {
-                $("#fromperiod").datepicker('setDate', '<%= HttpUtility.JavaScriptStringEncode(Request("FromDate")) %>');
-            }
-            else {
-                $("#fromperiod").datepicker('setDate', new Date());
-            }
-            if ('<%= HttpUtility.JavaScriptStringEncode(Request("ToDate")) %>' != "") {
-                $("#toperiod").datepicker('setDate', '<%= HttpUtility.JavaScriptStringEncode(Request("ToDate")) %>');
-            }
-            else {
-                $("#toperiod").datepicker('setDate', new Date());
-            }
+            $("#fromperiod").datepicker('setDate', '<%= HttpUtility.JavaScriptStringEncode(Request("FromDate")) %>' || new Date());
+            $("#toperiod").datepicker('setDate', '<%= HttpUtility.JavaScriptStringEncode(Request("ToDate")) %>' || new Date());
             CallMethod("LoadNS", {}, function (options) {
                 $("#DrpNsList").html(options);
                 if ('<%= HttpUtility.JavaScriptStringEncode(Request("TabLstCurNs")) %>' != "") {
