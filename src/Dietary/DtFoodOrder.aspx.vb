@@ -14,7 +14,7 @@ Partial Public Class Dietary_DtFoodOrder
         Dim objGenScript As New GenFunction
         Dim strTableData As String
         Dim sFromDate, sToDate As DateTime
-        Dim tblLoad As New DataTable
+        Dim tblLoad As DataTable
         Dim objOrd As New DietApprovalBLL
         Dim intSl As Integer = 0
         strTableData = ""
@@ -85,8 +85,7 @@ Partial Public Class Dietary_DtFoodOrder
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If IsPostBack = False Then
-            Dim withDietGroup As String = ""
-            withDietGroup = System.Configuration.ConfigurationManager.AppSettings("WithDietGroup")
+            Dim withDietGroup As String = System.Configuration.ConfigurationManager.AppSettings("WithDietGroup")
             If IsNothing(withDietGroup) Then
                 withDietGroup = "N"
             End If
@@ -97,13 +96,12 @@ Partial Public Class Dietary_DtFoodOrder
     <WebMethod()> _
     Public Shared Function LoadNS(ByVal paramData As Dictionary(Of String, String)) As String
         Dim objDt As New DiataryBLL
-        Dim tblNs As New DataTable
+        Dim tblNs As DataTable
         Dim intloop As Integer
         Dim strString As String = ""
         Try
             tblNs = objDt.LoadNS()
             If tblNs.Rows.Count > 0 Then
-                strString = ""
                 For intloop = 0 To tblNs.Rows.Count - 1
                     strString = strString & "<option value='" & IIf(Not IsDBNull(tblNs.Rows(intloop)("NS_CODE")), tblNs.Rows(intloop)("NS_CODE"), "") & "'>" & StrConv(IIf(IsDBNull(tblNs.Rows(intloop)("NSC_DESC")), "", tblNs.Rows(intloop)("NSC_DESC")), vbProperCase) & "</option>"
                 Next
@@ -119,10 +117,8 @@ Partial Public Class Dietary_DtFoodOrder
     <WebMethod()> _
     Public Shared Function PtnoConvert(ByVal paramData As Dictionary(Of String, String)) As String
         Dim objPat As New PatientBLL
-        Dim strAdmitted As String = ""
         Try
-            strAdmitted = objPat.PatientNumberConvert(paramData("PtNo"))
-            PtnoConvert = strAdmitted
+            PtnoConvert = objPat.PatientNumberConvert(paramData("PtNo"))
         Catch ex As Exception
             Dim objGenScript As New GenFunction
             objGenScript.AddToLogFile("Method : " & System.Reflection.MethodInfo.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
