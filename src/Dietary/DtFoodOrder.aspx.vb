@@ -98,15 +98,15 @@ Partial Public Class Dietary_DtFoodOrder
         Dim objDt As New DiataryBLL
         Dim tblNs As DataTable
         Dim intloop As Integer
-        Dim strString As String = ""
+        Dim strOptions As String = ""
         Try
             tblNs = objDt.LoadNS()
             If tblNs.Rows.Count > 0 Then
                 For intloop = 0 To tblNs.Rows.Count - 1
-                    strString = strString & "<option value='" & IIf(Not IsDBNull(tblNs.Rows(intloop)("NS_CODE")), tblNs.Rows(intloop)("NS_CODE"), "") & "'>" & StrConv(IIf(IsDBNull(tblNs.Rows(intloop)("NSC_DESC")), "", tblNs.Rows(intloop)("NSC_DESC")), vbProperCase) & "</option>"
+                    strOptions = strOptions & "<option value='" & IIf(Not IsDBNull(tblNs.Rows(intloop)("NS_CODE")), tblNs.Rows(intloop)("NS_CODE"), "") & "'>" & StrConv(IIf(IsDBNull(tblNs.Rows(intloop)("NSC_DESC")), "", tblNs.Rows(intloop)("NSC_DESC")), vbProperCase) & "</option>"
                 Next
             End If
-            LoadNS = strString
+            LoadNS = strOptions
         Catch ex As Exception
             Dim objGenScript As New GenFunction
             objGenScript.AddToLogFile("Method : " & System.Reflection.MethodInfo.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
